@@ -467,10 +467,40 @@ Public Class MainForm
             BGImage = Nothing
         End Try
 
+        SetSheetLayout(initialDataIndex)
+    End Sub
+
+    '===========================================================================
+    '機能：シートを初期状態にする（背景・印刷原点・空のデータ）
+    '引数：index...InitialDataのインデックス
+    '戻値：なし
+    '===========================================================================
+    Private Sub InitialSheet(ByVal index As Integer)
+        NumOfLineKey = InitialData(index).NumOfLineKey
+        BasePrintPosition = InitialData(index).BasePos
+        '===背景イメージのロード
+        Try
+            BGImage = Image.FromFile(InitialData(index).BGDispImageFileName)
+        Catch ex As Exception
+            BGImage = Nothing
+        End Try
+        '変更の確認は呼び出し元で済んでいるため、確認せずに新規作成
+        EditCheckFlag = False
+        TSMI_FileNew_Click(Me, EventArgs.Empty)
+        SetSheetLayout(index)
+    End Sub
+
+    '===========================================================================
+    '機能：シートの設定値・表示エリア・画面サイズ・表示バッファを設定し再描画する
+    '引数：index...InitialDataのインデックス
+    '戻値：なし
+    '===========================================================================
+    Private Sub SetSheetLayout(ByVal index As Integer)
         '初期設定を復元
-        InitialBasePrintPos = InitialData(initialDataIndex).BasePos
-        BaseLinePos = InitialData(initialDataIndex).BaseLinePos
-        ScreenSize = InitialData(initialDataIndex).ScreenSize
+        InitialBasePrintPos = InitialData(index).BasePos
+        BaseLinePos = InitialData(index).BaseLinePos
+        ScreenSize = InitialData(index).ScreenSize
+        DrawingKeyTextSize = New SizeF(CSng(InitialData(index).KeyWidth), CSng(InitialData(index).KeyHeight))
 
         '表示エリアサイズの設定
         GB_DrowArea.Size = New Size(CInt(MilliMaterToPixcel(ScreenSize.Width, CreateGraphics.DpiX)), CInt(MilliMaterToPixcel(ScreenSize.Height, CreateGraphics.DpiY)))
@@ -479,6 +509,10 @@ Public Class MainForm
         ' The frame height (Height minus ClientSize.Height) is added so that the client area, not
         ' the outer window, fits the drawing area.
         Me.Height = GB_DrowArea.Height + (Me.Height - ClientSize.Height) + 65
+        '表示バッファを表示エリアの大きさで作成
+        context = BufferedGraphicsManager.Current
+        context.MaximumBuffer = GB_DrowArea.Size
+        grafx = context.Allocate(GB_DrowArea.CreateGraphics(), New Rectangle(0, 0, GB_DrowArea.Width, GB_DrowArea.Height))
         '描画バッファへの書き込み
         DrawToBuffer()
         '再描画指示

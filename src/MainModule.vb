@@ -67,12 +67,21 @@ Module MainModule
         Dim KeyWidth As Double
         Dim KeyHeight As Double
     End Structure
-    Public InitialData() As InitialDataStrut
+    '0:NP320(24) 1:TD720(30) 2:TD710(18) 3:TD618(181)の順。単位はミリ（シートを4分割した各エリアに名前行とキー行が収まる）
+    Public InitialData() As InitialDataStrut = { _
+        New InitialDataStrut With {.BGDispImageFileName = "NP320_Disp.jpg", .BGPrintImageFileName = "NP320_Print.jpg", .ScreenSize = New SizeF(270, 180), .BasePos = New PointF(18.5F, 20), _
+            .BaseLinePos = New PointF(2, 3), .NameLabelPos = New PointF(5, 4), .NumOfLineKey = 24, .LineKeyStartPos = New PointF(5, 12), .KeyPitchX = 21, .KeyPitchY = 16, .KeyWidth = 17, .KeyHeight = 5}, _
+        New InitialDataStrut With {.BGDispImageFileName = "TD720_Disp.jpg", .BGPrintImageFileName = "TD720_Print.jpg", .ScreenSize = New SizeF(270, 180), .BasePos = New PointF(18.5F, 20), _
+            .BaseLinePos = New PointF(2, 3), .NameLabelPos = New PointF(5, 4), .NumOfLineKey = 30, .LineKeyStartPos = New PointF(5, 12), .KeyPitchX = 21, .KeyPitchY = 14, .KeyWidth = 17, .KeyHeight = 5}, _
+        New InitialDataStrut With {.BGDispImageFileName = "TD710_Disp.jpg", .BGPrintImageFileName = "TD710_Print.jpg", .ScreenSize = New SizeF(270, 180), .BasePos = New PointF(18.5F, 20), _
+            .BaseLinePos = New PointF(2, 3), .NameLabelPos = New PointF(5, 4), .NumOfLineKey = 18, .LineKeyStartPos = New PointF(5, 12), .KeyPitchX = 21, .KeyPitchY = 20, .KeyWidth = 17, .KeyHeight = 5}, _
+        New InitialDataStrut With {.BGDispImageFileName = "TD618_Disp.jpg", .BGPrintImageFileName = "TD618_Print.jpg", .ScreenSize = New SizeF(270, 180), .BasePos = New PointF(18.5F, 20), _
+            .BaseLinePos = New PointF(2, 3), .NameLabelPos = New PointF(5, 4), .NumOfLineKey = 18, .LineKeyStartPos = New PointF(5, 12), .KeyPitchX = 21, .KeyPitchY = 18, .KeyWidth = 17, .KeyHeight = 5}}
     Public CurrentDir As String                                             '実行時にディレクトリをセットする
     Dim BaseLinePenNumber As Integer                                        'Xラインの色を印刷時は１行ずつ変える
 
     '機種情報を持つ為の構造体(XML経由で設定可能)
-    Public IniConfigFileName As String                                  'ファイル名
+    Public IniConfigFileName As String = "ini.xml"                      'ファイル名
     Public Structure ApplicationInfo
         Public strType As String
         Public CompanyName As String
@@ -84,6 +93,12 @@ Module MainModule
         Public SheetInfo As Hashtable
     End Structure
     Public AppInfo As ApplicationInfo
+
+    '印刷モード（ShowPrintDialogの引数）
+    Public Enum PrintMode
+        Preview = 0                                                         'キー塗り・文字・十字線を印刷
+        PrintMark = 1                                                       '十字線のみ印刷
+    End Enum
 
     Public Sub ShowPrintDialog(mode As Integer)
         ' Static keeps the previous document so its PrinterSettings, the printer chosen last time,
@@ -340,6 +355,23 @@ Module MainModule
             End Set
         End Property
 
+
+        'index...エリア番号(0-3)　sheetCode...シートコード（キー数と位置はシートのInitialDataから決める）
+        Public Sub New(ByVal index As Integer, ByVal sheetCode As Integer)
+            Dim InitData As InitialDataStrut = InitialData(Array.IndexOf(New Integer() {SHEET_CODE_NP320, SHEET_CODE_TD720, SHEET_CODE_TD710, SHEET_CODE_TD618}, sheetCode))
+            DataLength = InitData.NumOfLineKey
+            LineKeyData.extensionNumberLabel = New Label
+            LineKeyData.nameTextBox = New TextBox
+            LineKeyData.BtnAllCopy = New Button
+            LineKeyData.BtnAllPaste = New Button
+            ReDim LineKeyData.lineKeyTextBox(DataLength - 1)
+            For i As Integer = 0 To DataLength - 1
+                LineKeyData.lineKeyTextBox(i) = New TextBox
+            Next i
+            ReDim LineKeyData.lineKeyPt(DataLength - 1)
+            ReDim LineKeyData.PrintingKeyFont(DataLength - 1)
+            SetObjectPosition(index, InitData)
+        End Sub
 
         'インデックスをパラメータとして、そのインデックスで予定されるシートの適切な場所に設定する
         Private Sub SetObjectPosition(ByVal index As Integer, ByRef InitData As InitialDataStrut)
