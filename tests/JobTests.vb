@@ -19,12 +19,12 @@ Public Class JobTests
     <Fact>
     Public Sub SheetButtonsLayOutTheirOwnKeys()
         Dim form As MainForm = StartMainForm()
-        '（ボタン, シートコード, キー数, InitialDataのインデックス）
-        For Each sheet As Integer() In {New Integer() {1, 30, 30, 1}, New Integer() {2, 18, 18, 2}, New Integer() {3, 181, 18, 3}, New Integer() {0, 24, 24, 0}}
+        '（ボタン＝InitialDataのインデックス, シートコード, キー数）
+        For Each sheet As Integer() In {New Integer() {1, 30, 30}, New Integer() {2, 18, 18}, New Integer() {3, 181, 18}, New Integer() {0, 24, 24}}
             SheetButtons(form)(sheet(0)).PerformClick()
             Assert.Equal(sheet(1), SheetCode)
             Assert.Equal(sheet(2), KeyBoxes(form, 3).Length)
-            Assert.Equal(InitialData(sheet(3)).KeyPitchY, LineKeyData4.lineKeyPt(6).Y - LineKeyData4.lineKeyPt(0).Y, 3)
+            Assert.Equal(InitialData(sheet(0)).KeyPitchY, LineKeyData4.lineKeyPt(6).Y - LineKeyData4.lineKeyPt(0).Y, 3)
         Next
     End Sub
 
