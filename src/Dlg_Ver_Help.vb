@@ -45,12 +45,19 @@ Public Class Dlg_Ver_Help
         Try
             Dim bmp As System.Drawing.Image
             bmp = System.Drawing.Image.FromFile(MainModule.AppInfo.HelpIconName)
-            ' Image.FromFile keeps the logo file locked for as long as the image stays in use.
+            ' Image.FromFile keeps the logo file locked for as long as the image stays in use, that is
+            ' until the dialog closes.
             LogoPictureBox.Image = bmp
         Catch ex As Exception
             Trace.WriteLine(ex.Message)
         End Try
 
+    End Sub
+
+    Private Sub Dlg_Ver_Help_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        ' Load reads the logo again at the next opening, so its image and file are released here.
+        If Not LogoPictureBox.Image Is Nothing Then LogoPictureBox.Image.Dispose()
+        LogoPictureBox.Image = Nothing
     End Sub
 
     Private Sub llbl_help_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llbl_help.LinkClicked

@@ -40,10 +40,10 @@ Public Class MainForm
         End If
 
         '===アプリケーション情報をメインウインドウに取り込み
-        AppInfo.HelpIconName = CurrentDir & "\" & AppInfo.HelpIconName
         If AppInfo.HelpIconName = "" Then
             Lpb_AppLogo.Visible = False
         Else
+            AppInfo.HelpIconName = CurrentDir & "\" & AppInfo.HelpIconName
             Try
                 ' A missing or unreadable logo is only traced and leaves the picture box empty.
                 BGDispImage = Image.FromFile(AppInfo.HelpIconName)
@@ -195,8 +195,10 @@ Public Class MainForm
     '===========================================================================
     Private Sub CreateLineKeyDisp(ByVal index As Integer, ByVal LineKey As LineKyeDataClass)
         ' Entry positions are stored in millimetres and converted using the drawing area's DPI.
-        Dim DpiX As Integer = CInt(GB_DrowArea.CreateGraphics.DpiX)
-        Dim DpiY As Integer = CInt(GB_DrowArea.CreateGraphics.DpiY)
+        Dim DrowAreaGraphics As Graphics = GB_DrowArea.CreateGraphics
+        Dim DpiX As Integer = CInt(DrowAreaGraphics.DpiX)
+        Dim DpiY As Integer = CInt(DrowAreaGraphics.DpiY)
+        DrowAreaGraphics.Dispose()
         With LineKey
             GB_DrowArea.SuspendLayout()
 
@@ -383,6 +385,10 @@ Public Class MainForm
         OpenFileDialog1.FileName = ""
         SaveFileDialog1.FileName = ""
         TSSLbl_FileStatus.Text = "新規作成"
+        ' The four sets are all replaced below, so their old controls are disposed, not only removed.
+        For Each OldControl As Control In GB_DrowArea.Controls.OfType(Of Control)().ToArray()
+            OldControl.Dispose()
+        Next
         GB_DrowArea.Controls.Clear()
         ' Set indexes 0 to 3 become part of the control names, which keeps the names unique across
         ' the four sets.
@@ -446,6 +452,7 @@ Public Class MainForm
         RBTemp.Checked = True
 
         '===背景イメージのロード
+        If Not BGImage Is Nothing Then BGImage.Dispose()
         Try
             ' An image that fails to load leaves a plain white sheet. Editing and the rest of the
             ' open still go ahead.
@@ -479,6 +486,7 @@ Public Class MainForm
         NumOfLineKey = InitialData(index).NumOfLineKey
         BasePrintPosition = InitialData(index).BasePos
         '===背景イメージのロード
+        If Not BGImage Is Nothing Then BGImage.Dispose()
         Try
             BGImage = Image.FromFile(InitialData(index).BGDispImageFileName)
         Catch ex As Exception
@@ -503,7 +511,9 @@ Public Class MainForm
         DrawingKeyTextSize = New SizeF(CSng(InitialData(index).KeyWidth), CSng(InitialData(index).KeyHeight))
 
         '表示エリアサイズの設定
-        GB_DrowArea.Size = New Size(CInt(MilliMaterToPixcel(ScreenSize.Width, CreateGraphics.DpiX)), CInt(MilliMaterToPixcel(ScreenSize.Height, CreateGraphics.DpiY)))
+        Using FormGraphics As Graphics = CreateGraphics()
+            GB_DrowArea.Size = New Size(CInt(MilliMaterToPixcel(ScreenSize.Width, FormGraphics.DpiX)), CInt(MilliMaterToPixcel(ScreenSize.Height, FormGraphics.DpiY)))
+        End Using
         '画面サイズ変更
         Me.Width = GB_ItemArea.Width + GB_DrowArea.Width + 40
         ' The frame height (Height minus ClientSize.Height) is added so that the client area, not
@@ -512,7 +522,11 @@ Public Class MainForm
         '表示バッファを表示エリアの大きさで作成
         context = BufferedGraphicsManager.Current
         context.MaximumBuffer = GB_DrowArea.Size
-        grafx = context.Allocate(GB_DrowArea.CreateGraphics(), New Rectangle(0, 0, GB_DrowArea.Width, GB_DrowArea.Height))
+        If Not grafx Is Nothing Then grafx.Dispose()
+        ' Paint renders into its own Graphics, so the area's Graphics is needed only to allocate.
+        Using DrowAreaGraphics As Graphics = GB_DrowArea.CreateGraphics()
+            grafx = context.Allocate(DrowAreaGraphics, New Rectangle(0, 0, GB_DrowArea.Width, GB_DrowArea.Height))
+        End Using
         '描画バッファへの書き込み
         DrawToBuffer()
         '再描画指示

@@ -165,16 +165,21 @@ Module MainModule
         drawFont = New Font(target.extensionNumberLabel.Font.Name, target.extensionNumberLabel.Font.Size)
         br = New SolidBrush(target.extensionNumberLabel.ForeColor)
         gr.DrawString(target.extensionNumberLabel.Text, drawFont, br, target.extensionNumberPt.X + drawToPage.X, target.extensionNumberPt.Y + drawToPage.Y)
+        drawFont.Dispose()
+        br.Dispose()
 
         drawFont = New Font(target.nameTextBox.Font.Name, target.nameTextBox.Font.Size)
         br = New SolidBrush(target.nameTextBox.ForeColor)
         gr.DrawString(target.nameTextBox.Text, drawFont, br, target.namePt.X + drawToPage.X, target.namePt.Y + drawToPage.Y)
+        drawFont.Dispose()
+        br.Dispose()
 
         ' Only the first NumOfLineKey keys are drawn; lineKey and lineKeyPt must hold at least
         ' that many entries.
         For i As Integer = 0 To NumOfLineKey - 1
             br = New SolidBrush(target.lineKey(i).BackColor)
             gr.FillRectangle(br, New RectangleF(target.lineKeyPt(i).X + drawToPage.X, target.lineKeyPt(i).Y + drawToPage.Y, DrawingKeyTextSize.Width, DrawingKeyTextSize.Height))
+            br.Dispose()
             drawFont = New Font(target.lineKey(i).Font.Name, target.lineKey(i).Font.Size)
             br = New SolidBrush(target.lineKey(i).ForeColor)
             rctf = New RectangleF(target.lineKeyPt(i).X + drawToPage.X, target.lineKeyPt(i).Y + drawToPage.Y, DrawingKeyTextSize.Width, DrawingKeyTextSize.Height)
@@ -182,7 +187,10 @@ Module MainModule
             ' below uses it.
             SetPrintSize(gr, target.lineKey(i).Text, drawFont, New SizeF(DrawingKeyTextSize.Width, DrawingKeyTextSize.Height), sf)
             gr.DrawString(target.lineKey(i).Text, drawFont, br, rctf, sf)
+            drawFont.Dispose()
+            br.Dispose()
         Next i
+        sf.Dispose()
     End Sub
 
     Private Sub pd_BasePrint(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
@@ -215,6 +223,7 @@ Module MainModule
             gr.DrawLine(bp, New PointF(CSng(tx), CSng(ty - 5)), New PointF(CSng(tx), CSng(ty + 5)))
             gr.DrawLine(bp, New PointF(CSng(tx - 5), CSng(ty)), New PointF(CSng(tx + 5), CSng(ty)))
         End With
+        bp.Dispose()
 
     End Sub
 
@@ -254,14 +263,16 @@ Module MainModule
     ''' Shrinks fnt in 0.1 pt steps until the text measures strictly smaller than Size in both
     ''' directions. The measuring box is twice the target, so an oversized result is reported rather
     ''' than clipped. Example: a 9 pt caption that first fits at 7.5 pt takes 15 reductions. Each
-    ''' new font has regular style.
+    ''' new font has regular style, and each font it replaces, the one passed in too, is disposed.
     ''' </summary>
     Public Sub SetPrintSize(ByRef gr As System.Drawing.Graphics, ByRef text As String, ByRef fnt As System.Drawing.Font, ByRef Size As SizeF, ByRef Format As System.Drawing.StringFormat)
         Dim drawingMeasure As SizeF
         Do While fnt.Size > 0
             drawingMeasure = gr.MeasureString(text, fnt, New SizeF(Size.Width * 2, Size.Height * 2), Format)
             If drawingMeasure.Width < Size.Width And drawingMeasure.Height < Size.Height Then Exit Sub
-            fnt = New Font(fnt.Name, CSng(fnt.Size - 0.1))
+            Dim smaller As Font = New Font(fnt.Name, CSng(fnt.Size - 0.1))
+            fnt.Dispose()
+            fnt = smaller
         Loop
     End Sub
 
@@ -565,7 +576,7 @@ Module MainModule
             elem = CType(Node.FirstChild(), XmlElement)
             While (Not elem Is Nothing)
                 sheetnum = CInt(elem.GetAttribute("sheet"))
-                If ((sheetnum <= 0) And (5 <= sheetnum)) Then        '読み込んだシート数が許容範囲を超えていた場合
+                If ((sheetnum <= 0) Or (5 <= sheetnum)) Then        '読み込んだシート数が許容範囲を超えていた場合
                     '仕方がないので次を読む
                     elem = CType(elem.NextSibling(), XmlElement)
                     Continue While
@@ -888,7 +899,7 @@ Module MainModule
         ProductName = System.Windows.Forms.Application.ProductName
         ' バージョンを取得する 
         Dim ver As System.Version = asmName.Version
-        VerInfo = ver.Major.ToString() + "." + ver.MajorRevision.ToString()
+        VerInfo = ver.Major.ToString() + "." + ver.Minor.ToString()
         FullVerInfo = VerInfo + "." + ver.Build.ToString() + "." + ver.Revision.ToString()
 
         ' 著作権を取得する 

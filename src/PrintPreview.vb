@@ -38,7 +38,10 @@ Public Class PrintPreview
         '描画したい大きさを設定
         context.MaximumBuffer = Pnl_Preview.Size
         'デフォルトのバッファを作成
-        grafx = context.Allocate(Pnl_Preview.CreateGraphics(), New Rectangle(0, 0, Pnl_Preview.Width, Pnl_Preview.Height))
+        ' Paint renders into its own Graphics, so the panel's Graphics is needed only to allocate.
+        Using PanelGraphics As Graphics = Pnl_Preview.CreateGraphics()
+            grafx = context.Allocate(PanelGraphics, New Rectangle(0, 0, Pnl_Preview.Width, Pnl_Preview.Height))
+        End Using
 
         'フォントサイズが大きい時キーに収まるようにフォントのポイントを設定
         Call SetFontToLineKey(LineKeyData1)
@@ -81,10 +84,13 @@ Public Class PrintPreview
                 ' The target box is scaled by the same ratios DrawString uses, so the fit matches
                 ' the preview rectangle.
                 Call SetPrintSize(gr, .lineKey(i).Text, f, New SizeF(DrawingKeyTextSize.Width * ratioX, DrawingKeyTextSize.Height * ratioY), sf)
+                If Not .PrintingKeyFont(i) Is Nothing Then .PrintingKeyFont(i).Dispose()
                 .PrintingKeyFont(i) = f
             Next
 
         End With
+        gr.Dispose()
+        sf.Dispose()
     End Sub
 
     Private Sub DrawToBuffer()
@@ -103,6 +109,8 @@ Public Class PrintPreview
         Dim i As Integer
         Dim ratioX As Double
         Dim ratioY As Double
+        Dim fnt As Font
+        Dim br As SolidBrush
 
         ratioX = Pnl_Preview.Width / MilliMaterToPixcel(297.0#, gr.DpiX)
         ratioY = Pnl_Preview.Height / MilliMaterToPixcel(210.0#, gr.DpiY)
@@ -116,33 +124,44 @@ Public Class PrintPreview
 
             ' The extension number and the name use their point as the top-left corner and are not
             ' centred like the key labels.
-            gr.DrawString(.extensionNumberLabel.Text, New Font(.extensionNumberLabel.Font.Name, .extensionNumberLabel.Font.Size), _
-                          New SolidBrush(.extensionNumberLabel.ForeColor), _
+            fnt = New Font(.extensionNumberLabel.Font.Name, .extensionNumberLabel.Font.Size)
+            br = New SolidBrush(.extensionNumberLabel.ForeColor)
+            gr.DrawString(.extensionNumberLabel.Text, fnt, br, _
                           CSng((.extensionNumberPt.X + BasePrintPosition.X) * ratioX), _
                           CSng((.extensionNumberPt.Y + BasePrintPosition.Y) * ratioY))
+            fnt.Dispose()
+            br.Dispose()
 
-            gr.DrawString(.nameTextBox.Text, New Font(.nameTextBox.Font.Name, .nameTextBox.Font.Size), _
-                          New SolidBrush(.nameTextBox.ForeColor), _
+            fnt = New Font(.nameTextBox.Font.Name, .nameTextBox.Font.Size)
+            br = New SolidBrush(.nameTextBox.ForeColor)
+            gr.DrawString(.nameTextBox.Text, fnt, br, _
                           CSng((.namePt.X + BasePrintPosition.X) * ratioX), _
                          CSng((.namePt.Y + BasePrintPosition.Y) * ratioY))
+            fnt.Dispose()
+            br.Dispose()
 
 
             For i = 0 To NumOfLineKey - 1
                 ' The fill is 0.5 mm narrower and shorter than the text box, before scaling, so it
                 ' stops short of the box's right and bottom edges.
-                gr.FillRectangle(New SolidBrush(.lineKey(i).BackColor), _
+                br = New SolidBrush(.lineKey(i).BackColor)
+                gr.FillRectangle(br, _
                                  New RectangleF(CSng((.lineKeyPt(i).X + BasePrintPosition.X) * ratioX), _
                                                 CSng((.lineKeyPt(i).Y + BasePrintPosition.Y) * ratioY), _
                                                 CSng((DrawingKeyTextSize.Width - 0.5) * ratioX), _
                                                 CSng((DrawingKeyTextSize.Height - 0.5) * ratioY)))
+                br.Dispose()
 
-                gr.DrawString(.lineKey(i).Text, .PrintingKeyFont(i), New SolidBrush(.lineKey(i).ForeColor), _
+                br = New SolidBrush(.lineKey(i).ForeColor)
+                gr.DrawString(.lineKey(i).Text, .PrintingKeyFont(i), br, _
                               New RectangleF(CSng((.lineKeyPt(i).X + BasePrintPosition.X) * ratioX), _
                                              CSng((.lineKeyPt(i).Y + BasePrintPosition.Y) * ratioY), _
                                              CSng((DrawingKeyTextSize.Width * ratioX)), _
                                              CSng((DrawingKeyTextSize.Height * ratioY))), sf)
+                br.Dispose()
             Next
         End With
+        sf.Dispose()
     End Sub
 
     Private Sub Pnl_Preview_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Pnl_Preview.Paint
@@ -171,6 +190,7 @@ Public Class PrintPreview
         ' to y + 5 and the horizontal arm from 95 to 105.
         e.Graphics.DrawLine(br, New PointF(CSng(x), CSng(y - 5)), New PointF(CSng(x), CSng(y + 5)))
         e.Graphics.DrawLine(br, New PointF(CSng(x - 5), CSng(y)), New PointF(CSng(x + 5), CSng(y)))
+        br.Dispose()
     End Sub
 
     Private Sub TSB_Print_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSB_Print.Click
@@ -222,6 +242,13 @@ Public Class PrintPreview
 
         Me.Refresh()
     End Sub
+    Private Sub PrintPreview_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        ' Load loads the image and allocates the buffer again at the next opening.
+        grafx.Dispose()
+        If Not PrintImage Is Nothing Then PrintImage.Dispose()
+        PrintImage = Nothing
+    End Sub
+
     Private Sub TSB_PrintMark_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSB_PrintMark.Click
         Call ShowPrintDialog(PrintMode.PrintMark)
         Me.Refresh()

@@ -14,6 +14,10 @@ Public Class JobTests
             Assert.Equal(24, KeyBoxes(form, area).Length)
         Next
         Assert.Equal(AppInfo.ProductName & " Ver." & AppInfo.VerInfo, form.Text)
+        Assert.Equal(Reflection.Assembly.GetEntryAssembly().GetName().Version.ToString(2), AppInfo.VerInfo)
+        '名前のないロゴは表示しない
+        form = StartMainForm("<App><AppInfo ProductName='P'/><HelpIcon name=''/><Sheet><NP320><SheetInfo SheetNumber='24'/></NP320></Sheet></App>")
+        Assert.False(form.Lpb_AppLogo.Visible)
     End Sub
 
     <Fact>
@@ -77,7 +81,9 @@ Public Class JobTests
         Dim form As MainForm = StartMainForm()
         SheetButtons(form)(1).PerformClick()
         LineKeyData1.lineKey(0).Text = "x"
+        Dim old As TextBox = LineKeyData1.lineKey(0)
         WhileModal(Sub() form.TSMI_FileNew.PerformClick(), Sub(d) Press(d, "No"))
+        Assert.True(old.IsDisposed)
         Assert.Equal("", LineKeyData1.lineKey(0).Text)
         Assert.Equal(30, KeyBoxes(form, 0).Length)
         Assert.Equal("新規作成", form.TSSLbl_FileStatus.Text)
@@ -148,6 +154,12 @@ Public Class JobTests
                    End Sub)
         Assert.Equal("水平方向:0.1mm", horizon)
         Assert.Equal("垂直方向:-0.1mm", vertical)
+        '閉じた後も開き直せる
+        WhileModal(Sub() form.TSMI_PrintPreview.PerformClick(),
+                   Sub(d)
+                       d.Refresh()
+                       d.Close()
+                   End Sub)
         Assert.Equal(InitialBasePrintPos.X + 0.1, BasePrintPosition.X, 3)
         Assert.NotNull(LineKeyData1.PrintingKeyFont(23))
     End Sub
@@ -192,12 +204,20 @@ Public Class JobTests
         Dim form As MainForm = StartMainForm()
         Dim company As String = ""
         Dim version As String = ""
-        WhileModal(Sub() form.TSMI_Help_Ver_Disp.PerformClick(),
-                   Sub(d)
-                       company = CType(d, Dlg_Ver_Help).lbl_Company.Text
-                       version = CType(d, Dlg_Ver_Help).lbl_VerInfo.Text
-                       Press(d, "OK")
-                   End Sub)
+        Dim logo As Image = Nothing
+        AppInfo.HelpIconName = Path.Combine(Path.GetDirectoryName(GetType(MainForm).Assembly.Location), "HelpIcon.jpg")
+        For Each shown As Integer In {1, 2}
+            WhileModal(Sub() form.TSMI_Help_Ver_Disp.PerformClick(),
+                       Sub(d)
+                           company = CType(d, Dlg_Ver_Help).lbl_Company.Text
+                           version = CType(d, Dlg_Ver_Help).lbl_VerInfo.Text
+                           logo = CType(d, Dlg_Ver_Help).LogoPictureBox.Image
+                           Press(d, "OK")
+                       End Sub)
+            Assert.NotNull(logo)
+            '閉じたダイアログのロゴは解放済みで、開き直すと読み直す
+            Assert.Throws(Of ArgumentException)(Function() logo.Width)
+        Next
         Assert.Equal("会社名 ： " & AppInfo.CompanyName, company)
         Assert.Equal("バージョン ： " & AppInfo.VerInfo, version)
         form = StartMainForm("<App><AppInfo ProductName='P' ProductVersion='1.0'/><HelpIcon name='HelpIcon.jpg'/><Sheet><NP320><SheetInfo SheetNumber='24' DisplayName='A'/></NP320></Sheet></App>")
