@@ -76,10 +76,10 @@ Public Class MainForm
         ' 181 to 3. The radio click handlers and the background image switch in the open handler
         ' hard-code the same pairs, so all three must change together.
         NumOfLineKeyToIndex = New Hashtable
-        NumOfLineKeyToIndex.Add(24, 0)
-        NumOfLineKeyToIndex.Add(30, 1)
-        NumOfLineKeyToIndex.Add(18, 2)
-        NumOfLineKeyToIndex.Add(181, 3)
+        NumOfLineKeyToIndex.Add(SHEET_CODE_NP320, 0)
+        NumOfLineKeyToIndex.Add(SHEET_CODE_TD720, 1)
+        NumOfLineKeyToIndex.Add(SHEET_CODE_TD710, 2)
+        NumOfLineKeyToIndex.Add(SHEET_CODE_TD618, 3)
 
         InitialSheet(CInt(NumOfLineKeyToIndex(SheetCode)))
 
@@ -105,8 +105,8 @@ Public Class MainForm
         Dim SheetIndex As Integer
         ' CategoryList order sets the display order of the groups. SheetList order sets the button
         ' order inside a group and which sheet starts selected.
-        Dim CategoryList As String() = {"NP320", "PLATIA", "CrosCore", "IP_OFFICE", "TD618"}
-        Dim SheetList As Integer() = {24, 30, 18, 181}
+        Dim CategoryList As String() = {SHEET_CATEGORY_NP320, SHEET_CATEGORY_PLATIA, SHEET_CATEGORY_CROSCORE, SHEET_CATEGORY_IPOFFICE, SHEET_CATEGORY_TD618}
+        Dim SheetList As Integer() = {SHEET_CODE_NP320, SHEET_CODE_TD720, SHEET_CODE_TD710, SHEET_CODE_TD618}
         Dim RBTemp As RadioButton
 
         SheetSelectTable = New Hashtable
@@ -149,13 +149,13 @@ Public Class MainForm
                             SheetSelectTable.Add(SheetIndex, RBTemp)
                             ToolTipOfMainForm.SetToolTip(RBTemp, SheetSelect.ToolTip)
                             Select Case SheetIndex
-                                Case 24
+                                Case SHEET_CODE_NP320
                                     AddHandler RBTemp.Click, AddressOf RB_Model24_Click
-                                Case 30
+                                Case SHEET_CODE_TD720
                                     AddHandler RBTemp.Click, AddressOf RB_Model30_Click
-                                Case 18
+                                Case SHEET_CODE_TD710
                                     AddHandler RBTemp.Click, AddressOf RB_Model18_Click
-                                Case 181
+                                Case SHEET_CODE_TD618
                                     AddHandler RBTemp.Click, AddressOf RB_Model181_Click
                             End Select
                         End If
@@ -457,16 +457,16 @@ Public Class MainForm
             ' An image that fails to load leaves a plain white sheet. Editing and the rest of the
             ' open still go ahead.
             Select Case SheetCode
-                Case 24
+                Case SHEET_CODE_NP320
                     initialDataIndex = 0
                     BGImage = Image.FromFile(InitialData(0).BGDispImageFileName)
-                Case 30
+                Case SHEET_CODE_TD720
                     initialDataIndex = 1
                     BGImage = Image.FromFile(InitialData(1).BGDispImageFileName)
-                Case 18
+                Case SHEET_CODE_TD710
                     initialDataIndex = 2
                     BGImage = Image.FromFile(InitialData(2).BGDispImageFileName)
-                Case 181
+                Case SHEET_CODE_TD618
                     initialDataIndex = 3
                     BGImage = Image.FromFile(InitialData(3).BGDispImageFileName)
             End Select
@@ -610,7 +610,7 @@ Public Class MainForm
         Dim RBTemp As RadioButton
 
         ' Clicking the sheet already selected neither prompts nor rebuilds.
-        If SheetCode = 24 Then Exit Sub
+        If SheetCode = SHEET_CODE_NP320 Then Exit Sub
         'ファイルを保存するか
         If FileSaveWithEditCheck() = False Then
             ' The click has already checked the new button, so the old sheet's button is checked
@@ -620,46 +620,46 @@ Public Class MainForm
             RBTemp.Checked = True
             Exit Sub
         End If
-        SheetCode = 24
+        SheetCode = SHEET_CODE_NP320
         NumOfLineKey = 24
         InitialSheet(0)
     End Sub
     Private Sub RB_Model30_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim RBTemp As RadioButton
 
-        If SheetCode = 30 Then Exit Sub
+        If SheetCode = SHEET_CODE_TD720 Then Exit Sub
         If FileSaveWithEditCheck() = False Then
             RBTemp = CType(SheetSelectTable(SheetCode), RadioButton)
             RBTemp.Checked = True
             Exit Sub
         End If
-        SheetCode = 30
+        SheetCode = SHEET_CODE_TD720
         NumOfLineKey = 30
         InitialSheet(1)
     End Sub
     Private Sub RB_Model18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim RBTemp As RadioButton
 
-        If SheetCode = 18 Then Exit Sub
+        If SheetCode = SHEET_CODE_TD710 Then Exit Sub
         If FileSaveWithEditCheck() = False Then
             RBTemp = CType(SheetSelectTable(SheetCode), RadioButton)
             RBTemp.Checked = True
             Exit Sub
         End If
-        SheetCode = 18
+        SheetCode = SHEET_CODE_TD710
         NumOfLineKey = 18
         InitialSheet(2)
     End Sub
     Private Sub RB_Model181_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim RBTemp As RadioButton
 
-        If SheetCode = 181 Then Exit Sub
+        If SheetCode = SHEET_CODE_TD618 Then Exit Sub
         If FileSaveWithEditCheck() = False Then
             RBTemp = CType(SheetSelectTable(SheetCode), RadioButton)
             RBTemp.Checked = True
             Exit Sub
         End If
-        SheetCode = 181
+        SheetCode = SHEET_CODE_TD618
         ' Code 181 uses 18 keys like code 18 but its own index 3. NumOfLineKey is set before
         ' InitialSheet, so anything built there gets the new key count.
         NumOfLineKey = 18

@@ -841,10 +841,10 @@ Module MainModule
         ai.SheetInfo.Add(SHEET_CATEGORY_TD618, h3)
         '
         'プラグインに対する情報を与える部分（プラグイン作成者が必要とする部分）
-        h1.Add(SHEET_CODE_NP320, New SheetStructure With {.SheetNumber = CInt("24"), .DisplayName = "4299851000-1", .ToolTip = "NP320用プリンタシート"})
-        h3.Add(SHEET_CODE_TD618, New SheetStructure With {.SheetNumber = CInt("181"), .DisplayName = "4384853000-1", .ToolTip = "TD618用プリンタシート"})
-        h2.Add(SHEET_CODE_TD720, New SheetStructure With {.SheetNumber = CInt("30"), .DisplayName = "4440852500-1", .ToolTip = "BIPS標準電話機(30ボタン用)プリンタシート"})
-        h2.Add(SHEET_CODE_TD710, New SheetStructure With {.SheetNumber = CInt("18"), .DisplayName = "4440852000-1", .ToolTip = "BIPS標準電話機(18ボタン用)プリンタシート"})
+        h1.Add(SHEET_CODE_NP320, New SheetStructure With {.SheetNumber = SHEET_CODE_NP320, .DisplayName = "4299851000-1", .ToolTip = "NP320用プリンタシート"})
+        h3.Add(SHEET_CODE_TD618, New SheetStructure With {.SheetNumber = SHEET_CODE_TD618, .DisplayName = "4384853000-1", .ToolTip = "TD618用プリンタシート"})
+        h2.Add(SHEET_CODE_TD720, New SheetStructure With {.SheetNumber = SHEET_CODE_TD720, .DisplayName = "4440852500-1", .ToolTip = "BIPS標準電話機(30ボタン用)プリンタシート"})
+        h2.Add(SHEET_CODE_TD710, New SheetStructure With {.SheetNumber = SHEET_CODE_TD710, .DisplayName = "4440852000-1", .ToolTip = "BIPS標準電話機(18ボタン用)プリンタシート"})
         '
         Try
             xmlDec = xmlDoc.CreateXmlDeclaration("1.0", "UTF-8", Nothing)

@@ -19,13 +19,13 @@ Public Class PrintPreview
             ' An unlisted SheetCode or a failed load leaves PrintImage Nothing, and the preview
             ' then shows only white.
             Select Case SheetCode
-                Case 24
+                Case SHEET_CODE_NP320
                     PrintImage = Image.FromFile(InitialData(0).BGPrintImageFileName)
-                Case 30
+                Case SHEET_CODE_TD720
                     PrintImage = Image.FromFile(InitialData(1).BGPrintImageFileName)
-                Case 18
+                Case SHEET_CODE_TD710
                     PrintImage = Image.FromFile(InitialData(2).BGPrintImageFileName)
-                Case 181
+                Case SHEET_CODE_TD618
                     PrintImage = Image.FromFile(InitialData(3).BGPrintImageFileName)
              End Select
         Catch ex As Exception
