@@ -598,7 +598,7 @@ Public Class MainForm
     '戻値：なし
     '===========================================================================
     Private Sub TSMI_SeatPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSMI_SeatPrint.Click
-        ShowPrintDialog(0)
+        ShowPrintDialog(PrintMode.Preview)
     End Sub
 
     '===========================================================================

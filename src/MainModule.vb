@@ -100,7 +100,7 @@ Module MainModule
         PrintMark = 1                                                       '十字線のみ印刷
     End Enum
 
-    Public Sub ShowPrintDialog(mode As Integer)
+    Public Sub ShowPrintDialog(mode As PrintMode)
         ' Static keeps the previous document so its PrinterSettings, the printer chosen last time,
         ' carry into the next dialog. A new PrintDocument is built on each call, so PrintPage
         ' handlers never accumulate on one document.
@@ -109,12 +109,12 @@ Module MainModule
         If Not (pd Is Nothing) Then td.PrinterSettings = pd.PrinterSettings
         pd = td
         td.DefaultPageSettings.Landscape = True
-        ' Mode 0 prints the label text and the cross; mode 1 prints only the cross. Any other
+        ' Preview prints the label text and the cross; PrintMark prints only the cross. Any other
         ' value attaches no handler.
         Select Case mode
-            Case 0
+            Case PrintMode.Preview
                 AddHandler td.PrintPage, AddressOf pd_NormalPrint
-            Case 1
+            Case PrintMode.PrintMark
                 AddHandler td.PrintPage, AddressOf pd_BasePrint
         End Select
         Dim dlg As New PrintDialog
