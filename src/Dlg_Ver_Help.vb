@@ -12,9 +12,6 @@ Public Class Dlg_Ver_Help
 
     Private Sub Dlg_Ver_Help_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim entry As System.Reflection.Assembly = System.Reflection.Assembly.GetEntryAssembly()
-        Dim name As System.Reflection.AssemblyName = entry.GetName()
-
         ' An empty value blanks the label so its designer placeholder text never shows.
         If MainModule.AppInfo.CompanyName = "" Then
             lbl_Company.Text = ""
@@ -43,11 +40,9 @@ Public Class Dlg_Ver_Help
         ' A missing or unreadable logo is only traced, so the dialog still opens, just without a
         ' logo.
         Try
-            Dim bmp As System.Drawing.Image
-            bmp = System.Drawing.Image.FromFile(MainModule.AppInfo.HelpIconName)
             ' Image.FromFile keeps the logo file locked for as long as the image stays in use, that is
             ' until the dialog closes.
-            LogoPictureBox.Image = bmp
+            LogoPictureBox.Image = System.Drawing.Image.FromFile(MainModule.AppInfo.HelpIconName)
         Catch ex As Exception
             Trace.WriteLine(ex.Message)
         End Try

@@ -21,7 +21,6 @@ Public Class MainForm
 
     Private Sub MainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim Index As Integer
-        Dim BGDispImage As Image
 
         ' Every relative name below is resolved against the working directory at start-up, which
         ' is not always the program's folder. This runs once, because repeating it would add the
@@ -46,8 +45,7 @@ Public Class MainForm
             AppInfo.HelpIconName = CurrentDir & "\" & AppInfo.HelpIconName
             Try
                 ' A missing or unreadable logo is only traced and leaves the picture box empty.
-                BGDispImage = Image.FromFile(AppInfo.HelpIconName)
-                Lpb_AppLogo.Image = BGDispImage
+                Lpb_AppLogo.Image = Image.FromFile(AppInfo.HelpIconName)
             Catch ex As Exception
                 Trace.WriteLine(ex.Message)
             End Try

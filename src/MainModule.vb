@@ -140,7 +140,6 @@ Module MainModule
         ' Draws one label area from the object's stored millimetre points, shifted by
         ' BasePrintPosition minus 5 mm. The alignment cross uses the same shift, so text and marks
         ' move together when the base position changes.
-        Dim target As LineKyeDataClass
         Dim br As SolidBrush
         Dim drawFont As Font
         Dim drawToPage As PointF
@@ -156,37 +155,35 @@ Module MainModule
         drawToPage.X += -5      'ボタン板のサイズ（名前のための部分３ミリ＋XYライン部分の２ミリ）
         drawToPage.Y += -5      'ボタン板のサイズ（名前のための部分３ミリ＋XYライン部分の２ミリ）
         '
-        target = lineKey
-
         ' Only the name and size are copied, so the control's style is dropped. The size is taken
         ' in points, so glyph height does not depend on the millimetre page unit. The extension
         ' number and name are drawn at a point with no fitting; only key captions are shrunk to
         ' their box.
-        drawFont = New Font(target.extensionNumberLabel.Font.Name, target.extensionNumberLabel.Font.Size)
-        br = New SolidBrush(target.extensionNumberLabel.ForeColor)
-        gr.DrawString(target.extensionNumberLabel.Text, drawFont, br, target.extensionNumberPt.X + drawToPage.X, target.extensionNumberPt.Y + drawToPage.Y)
+        drawFont = New Font(lineKey.extensionNumberLabel.Font.Name, lineKey.extensionNumberLabel.Font.Size)
+        br = New SolidBrush(lineKey.extensionNumberLabel.ForeColor)
+        gr.DrawString(lineKey.extensionNumberLabel.Text, drawFont, br, lineKey.extensionNumberPt.X + drawToPage.X, lineKey.extensionNumberPt.Y + drawToPage.Y)
         drawFont.Dispose()
         br.Dispose()
 
-        drawFont = New Font(target.nameTextBox.Font.Name, target.nameTextBox.Font.Size)
-        br = New SolidBrush(target.nameTextBox.ForeColor)
-        gr.DrawString(target.nameTextBox.Text, drawFont, br, target.namePt.X + drawToPage.X, target.namePt.Y + drawToPage.Y)
+        drawFont = New Font(lineKey.nameTextBox.Font.Name, lineKey.nameTextBox.Font.Size)
+        br = New SolidBrush(lineKey.nameTextBox.ForeColor)
+        gr.DrawString(lineKey.nameTextBox.Text, drawFont, br, lineKey.namePt.X + drawToPage.X, lineKey.namePt.Y + drawToPage.Y)
         drawFont.Dispose()
         br.Dispose()
 
         ' Only the first NumOfLineKey keys are drawn; lineKey and lineKeyPt must hold at least
         ' that many entries.
         For i As Integer = 0 To NumOfLineKey - 1
-            br = New SolidBrush(target.lineKey(i).BackColor)
-            gr.FillRectangle(br, New RectangleF(target.lineKeyPt(i).X + drawToPage.X, target.lineKeyPt(i).Y + drawToPage.Y, DrawingKeyTextSize.Width, DrawingKeyTextSize.Height))
+            br = New SolidBrush(lineKey.lineKey(i).BackColor)
+            gr.FillRectangle(br, New RectangleF(lineKey.lineKeyPt(i).X + drawToPage.X, lineKey.lineKeyPt(i).Y + drawToPage.Y, DrawingKeyTextSize.Width, DrawingKeyTextSize.Height))
             br.Dispose()
-            drawFont = New Font(target.lineKey(i).Font.Name, target.lineKey(i).Font.Size)
-            br = New SolidBrush(target.lineKey(i).ForeColor)
-            rctf = New RectangleF(target.lineKeyPt(i).X + drawToPage.X, target.lineKeyPt(i).Y + drawToPage.Y, DrawingKeyTextSize.Width, DrawingKeyTextSize.Height)
+            drawFont = New Font(lineKey.lineKey(i).Font.Name, lineKey.lineKey(i).Font.Size)
+            br = New SolidBrush(lineKey.lineKey(i).ForeColor)
+            rctf = New RectangleF(lineKey.lineKeyPt(i).X + drawToPage.X, lineKey.lineKeyPt(i).Y + drawToPage.Y, DrawingKeyTextSize.Width, DrawingKeyTextSize.Height)
             ' fnt is passed ByRef, so drawFont comes back as the shrunk font and the DrawString
             ' below uses it.
-            SetPrintSize(gr, target.lineKey(i).Text, drawFont, New SizeF(DrawingKeyTextSize.Width, DrawingKeyTextSize.Height), sf)
-            gr.DrawString(target.lineKey(i).Text, drawFont, br, rctf, sf)
+            SetPrintSize(gr, lineKey.lineKey(i).Text, drawFont, New SizeF(DrawingKeyTextSize.Width, DrawingKeyTextSize.Height), sf)
+            gr.DrawString(lineKey.lineKey(i).Text, drawFont, br, rctf, sf)
             drawFont.Dispose()
             br.Dispose()
         Next i
@@ -520,8 +517,6 @@ Module MainModule
     Public Function OpenAsFileName(fileName As String) As Boolean
         Dim xmlDoc As New XmlDocument()
         Dim isabnormal As Boolean
-        Dim rootName As String
-        Dim childName As String
         Dim sheetnum As Integer
         Dim KeyNum As Integer
         Dim PrintObject As LineKyeDataClass
@@ -530,7 +525,6 @@ Module MainModule
         Dim SheetType As Integer
         Dim InitialDataStruct As InitialDataStrut
         Dim KeyNumber As Integer = 0
-        Dim ReadFromXML_RecordNumber As Integer = 0
         Dim BackColorName As String
         Dim FrontColorName As String
         Dim ElementString As String
