@@ -10,8 +10,8 @@ Public Class MainForm
     Private EditCheckFlag As Boolean = False
     ''' <summary>コピー元キーデータオブジェクト</summary>
     Private SrcLineKeyData As LineKyeDataClass = Nothing
-    ''' <summary>ラインキーシート毎ライン数変換テーブル</summary>
-    Private NumOfLineKeyToIndex As Hashtable
+    ''' <summary>シートコードからInitialDataのインデックスへの変換テーブル</summary>
+    Private SheetCodeToIndex As Hashtable
     ''' <summary>ラインキーシート選択用ラジオボタンテーブル</summary>
     Private SheetSelectTable As Hashtable
     ''' <summary>メインフォーム用ツールチップ</summary>
@@ -73,13 +73,13 @@ Public Class MainForm
         ' Maps a sheet code to its InitialData and InitialSheet index: 24 to 0, 30 to 1, 18 to 2,
         ' 181 to 3. The radio click handlers and the background image switch in the open handler
         ' hard-code the same pairs, so all three must change together.
-        NumOfLineKeyToIndex = New Hashtable
-        NumOfLineKeyToIndex.Add(SHEET_CODE_NP320, 0)
-        NumOfLineKeyToIndex.Add(SHEET_CODE_TD720, 1)
-        NumOfLineKeyToIndex.Add(SHEET_CODE_TD710, 2)
-        NumOfLineKeyToIndex.Add(SHEET_CODE_TD618, 3)
+        SheetCodeToIndex = New Hashtable
+        SheetCodeToIndex.Add(SHEET_CODE_NP320, 0)
+        SheetCodeToIndex.Add(SHEET_CODE_TD720, 1)
+        SheetCodeToIndex.Add(SHEET_CODE_TD710, 2)
+        SheetCodeToIndex.Add(SHEET_CODE_TD618, 3)
 
-        InitialSheet(CInt(NumOfLineKeyToIndex(SheetCode)))
+        InitialSheet(CInt(SheetCodeToIndex(SheetCode)))
 
         'キャプションにバージョン情報を付加
         Text = AppInfo.ProductName & " Ver." & AppInfo.VerInfo
@@ -100,7 +100,7 @@ Public Class MainForm
         Dim SheetSelect As SheetStructure
         Dim SheetGroupName As String
         Dim SheetCode As Integer
-        Dim SheetIndex As Integer
+        Dim SheetNumber As Integer
         ' CategoryList order sets the display order of the groups. SheetList order sets the button
         ' order inside a group and which sheet starts selected.
         Dim CategoryList As String() = {SHEET_CATEGORY_NP320, SHEET_CATEGORY_PLATIA, SHEET_CATEGORY_CROSCORE, SHEET_CATEGORY_IPOFFICE, SHEET_CATEGORY_TD618}
@@ -129,8 +129,8 @@ Public Class MainForm
                     CurrentTopPos = CurrentTopPos + CategoryNameLabel.Height + 1
 
                     '対応可能なシートについてラジオボタンを作成するループ
-                    For Each SheetIndex In SheetList
-                        SheetSelect = CType(SheetGroup(SheetIndex), SheetStructure)
+                    For Each SheetNumber In SheetList
+                        SheetSelect = CType(SheetGroup(SheetNumber), SheetStructure)
                         ' A SheetNumber of 0 means the group does not offer that sheet, so no
                         ' button is made.
                         If SheetSelect.SheetNumber <> 0 Then
@@ -144,9 +144,9 @@ Public Class MainForm
                             GB_SheetSelect.Controls.Add(RBTemp)
                             ' Hashtable.Add throws on a duplicate key, so each sheet code may be
                             ' offered under only one category.
-                            SheetSelectTable.Add(SheetIndex, RBTemp)
+                            SheetSelectTable.Add(SheetNumber, RBTemp)
                             ToolTipOfMainForm.SetToolTip(RBTemp, SheetSelect.ToolTip)
-                            Select Case SheetIndex
+                            Select Case SheetNumber
                                 Case SHEET_CODE_NP320
                                     AddHandler RBTemp.Click, AddressOf RB_Model24_Click
                                 Case SHEET_CODE_TD720
@@ -157,7 +157,7 @@ Public Class MainForm
                                     AddHandler RBTemp.Click, AddressOf RB_Model181_Click
                             End Select
                         End If
-                    Next SheetIndex
+                    Next SheetNumber
                     CurrentTopPos = CurrentTopPos + 8
                 End If
             End If
@@ -167,14 +167,14 @@ Public Class MainForm
         SheetCode = 0
         ' The first code in SheetList order that got a button becomes the starting sheet. This
         ' stays 0 if no category offered any sheet, which makes Load exit.
-        For Each SheetIndex In SheetList
-            RBTemp = CType(SheetSelectTable(SheetIndex), RadioButton)
+        For Each SheetNumber In SheetList
+            RBTemp = CType(SheetSelectTable(SheetNumber), RadioButton)
             If Not RBTemp Is Nothing Then
                 RBTemp.Checked = True
-                SheetCode = SheetIndex
+                SheetCode = SheetNumber
                 Exit For
             End If
-        Next SheetIndex
+        Next SheetNumber
 
         ' The group height follows the buttons actually created, and the two boxes below are moved
         ' to sit 10 px under it.

@@ -45,7 +45,7 @@ Module MainModule
     Public LineKeyData4 As LineKyeDataClass                                 '追記シートに書かれる内容
     Dim PrevSheetCode As Integer                                            'まいたーにょ副作用をなくすための退避エリアとして
     Dim PrevNumOfLineKey As Integer                                         '　同等に作られた
-    Dim PrevBaseLinePos As PointF
+    Dim PrevBasePrintPosition As PointF
     Dim PrevLineKeyData1 As LineKyeDataClass                                           '同上（CurrentからPreviousへデータ退避）
     Dim PrevLineKeyData2 As LineKyeDataClass
     Dim PrevLineKeyData3 As LineKyeDataClass
@@ -391,14 +391,14 @@ Module MainModule
             Dim indexNum As Integer
             Dim objX As Double
             Dim objY As Double
-            Dim KeyGroupSize As Integer
+            Dim KeyGroupCount As Integer
 
             objX = (index Mod 2) * (InitData.ScreenSize.Width / 2)
             objY = Int(index / 2) * (InitData.ScreenSize.Height / 2)
             ' Keys are laid out six per row, and the row count is NumOfLineKey / 6 rounded down.
             ' So 30 keys give 5 rows and 18 give 3, while any keys beyond a multiple of six get no
             ' position. lineKeyPt must already hold rows * 6 entries.
-            KeyGroupSize = CInt(Int(InitData.NumOfLineKey / 6))  '規定では１グループ４～９個だが、面倒くさいので６個に特化
+            KeyGroupCount = CInt(Int(InitData.NumOfLineKey / 6))  '規定では１グループ４～９個だが、面倒くさいので６個に特化
 
             LineKeyData.extensionNumberPt.X = CSng(objX + InitData.NameLabelPos.X)
             LineKeyData.extensionNumberPt.Y = CSng(objY + InitData.NameLabelPos.Y)
@@ -406,7 +406,7 @@ Module MainModule
             LineKeyData.namePt.Y = CSng(objY + InitData.NameLabelPos.Y)
 
             indexNum = 0
-            For row = 0 To KeyGroupSize - 1
+            For row = 0 To KeyGroupCount - 1
                 For col = 0 To 5
                     LineKeyData.lineKeyPt(indexNum).X = CSng(objX + InitData.LineKeyStartPos.X + col * InitData.KeyPitchX)
                     LineKeyData.lineKeyPt(indexNum).Y = CSng(objY + InitData.LineKeyStartPos.Y + row * InitData.KeyPitchY)
@@ -660,11 +660,10 @@ Module MainModule
     Public Sub CopyCurrentDataToPreviousArea()
         ' LineKeyData1-4 are class references, so the saved copies share the same objects and
         ' controls. Edits made through the current data also appear here; only replacing the
-        ' objects, as OpenAsFileName does, leaves the previous ones intact. PrevBaseLinePos holds
-        ' BasePrintPosition, not BaseLinePos.
+        ' objects, as OpenAsFileName does, leaves the previous ones intact.
         PrevSheetCode = SheetCode
         PrevNumOfLineKey = NumOfLineKey
-        PrevBaseLinePos = BasePrintPosition
+        PrevBasePrintPosition = BasePrintPosition
         PrevLineKeyData1 = LineKeyData1
         PrevLineKeyData2 = LineKeyData2
         PrevLineKeyData3 = LineKeyData3
@@ -673,7 +672,7 @@ Module MainModule
     Public Sub CopyPreviousAreaToCurrentData()
         SheetCode = PrevSheetCode
         NumOfLineKey = PrevNumOfLineKey
-        BasePrintPosition = PrevBaseLinePos
+        BasePrintPosition = PrevBasePrintPosition
         LineKeyData1 = PrevLineKeyData1
         LineKeyData2 = PrevLineKeyData2
         LineKeyData3 = PrevLineKeyData3

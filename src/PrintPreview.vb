@@ -165,7 +165,7 @@ Public Class PrintPreview
     End Sub
 
     Private Sub Pnl_Preview_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Pnl_Preview.Paint
-        Dim br As Pen  '十字線に使うブラシ
+        Dim bp As Pen  '十字線に使うペン
         Dim x, y As Double
 
         ' All coordinates drawn below are millimetres. Text and key positions are also multiplied
@@ -180,7 +180,7 @@ Public Class PrintPreview
         Call DrawString(e.Graphics, LineKeyData3)
         Call DrawString(e.Graphics, LineKeyData4)
 
-        br = GetBaseLinePen()
+        bp = GetBaseLinePen()
 
         '基準線印刷
         x = BasePrintPosition.X + BaseLinePos.X
@@ -188,9 +188,9 @@ Public Class PrintPreview
 
         ' The arms reach 5 mm each way. For example, with x = 100 the vertical arm runs from y - 5
         ' to y + 5 and the horizontal arm from 95 to 105.
-        e.Graphics.DrawLine(br, New PointF(CSng(x), CSng(y - 5)), New PointF(CSng(x), CSng(y + 5)))
-        e.Graphics.DrawLine(br, New PointF(CSng(x - 5), CSng(y)), New PointF(CSng(x + 5), CSng(y)))
-        br.Dispose()
+        e.Graphics.DrawLine(bp, New PointF(CSng(x), CSng(y - 5)), New PointF(CSng(x), CSng(y + 5)))
+        e.Graphics.DrawLine(bp, New PointF(CSng(x - 5), CSng(y)), New PointF(CSng(x + 5), CSng(y)))
+        bp.Dispose()
     End Sub
 
     Private Sub TSB_Print_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSB_Print.Click
