@@ -3,6 +3,8 @@ Public Class PrintPreview
     Dim grafx As BufferedGraphics '画像
 
     Dim PrintImage As Image
+    Const PrintWidth As Double = 297.0#  '印刷幅(mm)
+    Const PrintHeight As Double = 210.0#  '印刷高さ(mm)
     Private Sub PrintPreview_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
         Dim dispPosX, dispPosY As Double
@@ -67,8 +69,6 @@ Public Class PrintPreview
         gr = Me.Pnl_Preview.CreateGraphics
         gr.PageUnit = GraphicsUnit.Millimeter
 
-        Const PrintWidth As Double = 297.0#  '印刷幅(mm)
-        Const PrintHeight As Double = 210.0#  '印刷高さ(mm)
         Dim ratioX As Double = Pnl_Preview.Width / MilliMaterToPixcel(PrintWidth, gr.DpiX)
         Dim ratioY As Double = Pnl_Preview.Height / MilliMaterToPixcel(PrintHeight, gr.DpiY)
 
@@ -112,8 +112,8 @@ Public Class PrintPreview
         Dim fnt As Font
         Dim br As SolidBrush
 
-        ratioX = Pnl_Preview.Width / MilliMaterToPixcel(297.0#, gr.DpiX)
-        ratioY = Pnl_Preview.Height / MilliMaterToPixcel(210.0#, gr.DpiY)
+        ratioX = Pnl_Preview.Width / MilliMaterToPixcel(PrintWidth, gr.DpiX)
+        ratioY = Pnl_Preview.Height / MilliMaterToPixcel(PrintHeight, gr.DpiY)
 
 
         sf.Alignment = StringAlignment.Center
