@@ -1,4 +1,4 @@
-'shared/JOBS.md の各ジョブを、MainFormがつないだとおりに通すテスト（1ジョブ1テスト）
+'プログラムの各機能を、MainFormがつないだとおりに通すテスト（1機能1テスト）
 Public Class JobTests
     Private Shared Function SheetButtons(ByVal form As MainForm) As RadioButton()
         Return form.GB_SheetSelect.Controls.OfType(Of RadioButton)().ToArray()

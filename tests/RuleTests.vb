@@ -1,4 +1,4 @@
-'ジョブが拠って立つ規則（設定ファイル・記録の読み込み・配置・十字線の色・文字の縮小）のテスト
+'各機能が拠って立つ規則（設定ファイル・記録の読み込み・配置・十字線の色・文字の縮小）のテスト
 Public Class RuleTests
     Private Const OnlyNP320 As String = "<App><AppInfo CompanyName='C' ProductName='P' ProductVersion='1.0' Copyright=''/><HelpIcon name='HelpIcon.jpg'/><Sheet><NP320 Disp='電話機'><SheetInfo SheetNumber='99' DisplayName='B'/><SheetInfo SheetNumber='24' DisplayName='A'/></NP320></Sheet></App>"
 
